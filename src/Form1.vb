@@ -64,6 +64,14 @@ Public Class Form1
         AddHandler picImage.MouseDown, AddressOf mDown
     End Sub
 
+    Private Sub mDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        down = e.Location
+    End Sub
+
+    Private Sub mUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+        up = e.Location
+    End Sub
+
     Private Sub loadImage(ByVal strFilePath As String)
         picBoxSize()
         ifSaved = False

@@ -110,7 +110,6 @@ Public Class Form1
         FileTypeCombo.SelectedIndex = 0
         ColorDepthCombo.SelectedIndex = 0
         outPathBox.Text = "C:\temp"
-        strPath = outPathBox.Text
         debugStatusLabel.Text = "Open a file to proceed."
         ConvertButton.Enabled = False
         SourceFileSizeOutput.Text = "No file loaded"

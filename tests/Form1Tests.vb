@@ -1,0 +1,162 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Drives the real Form1 as a user would, in a folder emptied for each test: the program's relative
+''' paths (NiceSlice.ini, C:\temp\...) land there. The folder itself stays, since Mono's file dialog
+''' hangs when the last folder it was used in is gone.
+''' </summary>
+Public Class Form1Tests
+    Implements IDisposable
+
+    Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "FaxView.Tests")
+    Private ReadOnly form As Form1
+
+    Public Sub New()
+        If Directory.Exists(folder) Then Directory.Delete(folder, True)
+        Directory.CreateDirectory(folder)
+        Environment.CurrentDirectory = folder
+        form = New Form1()
+        form.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        form.Close()
+    End Sub
+
+    ''' <summary>A width x height PNG whose pixel (x, y) is Source(x, y).</summary>
+    Private Function MakeImage(ByVal width As Integer, ByVal height As Integer) As String
+        Dim file As String = Path.Combine(folder, "terrain.png")
+        Using bmp As New Bitmap(width, height)
+            For x = 0 To width - 1
+                For y = 0 To height - 1
+                    bmp.SetPixel(x, y, Source(x, y))
+                Next
+            Next
+            bmp.Save(file, Imaging.ImageFormat.Png)
+        End Using
+        Return file
+    End Function
+
+    Private Shared Function Source(ByVal x As Integer, ByVal y As Integer) As Color
+        Return Color.FromArgb(x Mod 256, y Mod 256, (x \ 256) * 64 + (y \ 256) * 16 + (x + y) Mod 16)
+    End Function
+
+    Private Sub OpenImage(ByVal width As Integer, ByVal height As Integer)
+        Using New Dialogs("Open|" & MakeImage(width, height))
+            form.btnOpen.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StartShowsTheDefaults()
+        Assert.Equal("256 (Max)", form.TexSizeCombo.Text)
+        Assert.Equal("BMP", form.FileTypeCombo.Text)
+        Assert.Equal("Indexed (8-bit)", form.ColorDepthCombo.Text)
+        Assert.Equal("DEF", form.PrefixTextBox.Text)
+        Assert.Equal("001", form.StartCountBox.Text)
+        Assert.Equal("C:\temp", form.outPathBox.Text)
+        Assert.Equal("No file loaded", form.SourceFileSizeOutput.Text)
+        Assert.False(form.TexSizeCombo.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub OpenShowsTheImageAndItsFigures_AndTextureSizeChangesThem()
+        OpenImage(500, 260)
+        Assert.NotNull(form.picImage.Image)
+        Assert.Equal(New Size(256, 256), form.picImage.Size)
+        Assert.True(form.TexSizeCombo.Enabled)
+        Assert.Equal("Source Size: 500x260", form.SourceFileSizeOutput.Text)
+        Assert.Equal("Texture Size: 256 x 256", form.TexSizeOutput.Text)
+        Assert.Equal("Slice Size: 240 x 240", form.SliceSizeOutput.Text)
+        Assert.Equal("Total Slices: 2", form.SliceTotalOutput.Text)
+
+        form.TexSizeCombo.SelectedIndex = 2
+        Assert.Equal("Texture Size: 64 x 64", form.TexSizeOutput.Text)
+        Assert.Equal("Slice Size: 60 x 60", form.SliceSizeOutput.Text)
+        Assert.Equal("Total Slices: 32", form.SliceTotalOutput.Text)
+    End Sub
+
+    <Fact>
+    Public Sub FileTypeSetsAndLocksColorDepth()
+        form.FileTypeCombo.SelectedIndex = 2
+        Assert.Equal("RGB (24-bit)", form.ColorDepthCombo.Text)
+        Assert.False(form.ColorDepthCombo.Enabled)
+        form.FileTypeCombo.SelectedIndex = 4
+        Assert.Equal("Indexed (8-bit)", form.ColorDepthCombo.Text)
+        Assert.False(form.ColorDepthCombo.Enabled)
+        form.FileTypeCombo.SelectedIndex = 0
+        Assert.True(form.ColorDepthCombo.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ZoomUnZoomAndNormal_OnlyWithAnImageOpen()
+        form.btnZoom.PerformClick()
+        Assert.Equal(New Size(256, 256), form.picImage.Size)
+        OpenImage(300, 300)
+        form.btnZoom.PerformClick()
+        Assert.Equal(New Size(320, 320), form.picImage.Size)
+        form.btnUnZoom.PerformClick()
+        Assert.Equal(New Size(256, 256), form.picImage.Size)
+        form.btnZoom.PerformClick()
+        form.btnZoom.PerformClick()
+        form.btnNormal.PerformClick()
+        Assert.Equal(New Size(256, 256), form.picImage.Size)
+    End Sub
+
+    <Fact>
+    Public Sub ToolbarHideAndShow()
+        form.MenuItem8.PerformClick()
+        Assert.False(form.btnZoom.Visible Or form.btnUnZoom.Visible Or form.btnNormal.Visible)
+        form.MenuItem9.PerformClick()
+        Assert.True(form.btnZoom.Visible And form.btnUnZoom.Visible And form.btnNormal.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub CloseAsksBeforeClosingAnUnsavedImage()
+        OpenImage(300, 300)
+        Using answers As New Dialogs("No")
+            form.btnClose.PerformClick()
+            Assert.Equal("Do you want to close the image without saving?", answers.Messages.Single())
+        End Using
+        Assert.NotNull(form.picImage.Image)
+        Assert.Equal("No file loaded", form.SourceFileSizeOutput.Text)
+        Using New Dialogs("Yes")
+            form.MenuItem4.PerformClick()
+        End Using
+        Assert.Null(form.picImage.Image)
+    End Sub
+
+    <Fact>
+    Public Sub AboutOpensForm2WithTheTitle()
+        form.MenuItem12.PerformClick()
+        Dim about As Form2 = Application.OpenForms.OfType(Of Form2)().Single()
+        Assert.Equal(form.Text, about.Label1.Text)
+        about.btnOK.PerformClick()
+        Assert.Empty(Application.OpenForms.OfType(Of Form2)())
+    End Sub
+
+    <Fact>
+    Public Sub SliceTo24BitBmpWritesWrappedTiles()
+        OpenImage(500, 260)
+        form.TexSizeCombo.SelectedIndex = 2
+        form.ColorDepthCombo.SelectedIndex = 1
+        Using answers As New Dialogs("OK")
+            form.Button1.PerformClick()
+            Assert.Equal("Success slicing complete!", answers.Messages.Single())
+        End Using
+        ' Texture 64, slice 60: tile pixel (x, y) outside the corner blocks is the cell's pixel
+        ' (x - 2, y - 2), wrapped into 0..59.
+        For Each tile In {New With {.Name = "DEF001", .Left = 0}, New With {.Name = "DEF002", .Left = 60}}
+            Using bmp As New Bitmap("C:\temp\" & tile.Name & ".BMP")
+                Assert.Equal(New Size(64, 64), bmp.Size)
+                For x = 0 To 63
+                    For y = 0 To 63
+                        If (x < 2 Or x > 61) And (y < 2 Or y > 61) Then Continue For
+                        Assert.Equal(Source(tile.Left + (x + 58) Mod 60, (y + 58) Mod 60).ToArgb(), bmp.GetPixel(x, y).ToArgb())
+                    Next
+                Next
+                Assert.Equal(Source(tile.Left + 59, 59).ToArgb(), bmp.GetPixel(0, 0).ToArgb())
+            End Using
+        Next
+    End Sub
+End Class

@@ -85,6 +85,7 @@ Public Class Form1
         curF = 0
         For i = 0 To (totFrame - 1)
             objImage.SelectActiveFrame(objDimension, curF)
+            objImage.Save(strPath & curF & ".tif", ImageFormat.Tiff)
             curF = curF + 1
         Next
         ' The loop above left curF at totFrame, so it is reset to show the first frame.
@@ -246,6 +247,7 @@ Public Class Form1
             Dim myEncoderParameters As New System.Drawing.Imaging.EncoderParameters(1)
             Dim myEncoderParameter1 As New System.Drawing.Imaging.EncoderParameter(myEncoder1, System.Drawing.Imaging.EncoderValue.MultiFrame)
             myEncoderParameters.Param(0) = myEncoderParameter1
+            tmpBMP.Save(strFileName, myImageCodecInfo, myEncoderParameters)
             frameCount = 1
             Dim i2 As System.Drawing.Bitmap
             Try
@@ -282,7 +284,7 @@ Public Class Form1
         Try
             frameCount = 1
             For i = 0 To frameCount
-                pageNo = 1
+                pageNo = i
                 If File.Exists(strPath & pageNo & ".tif") Then
                     File.Delete(strPath & pageNo & ".tif")
                 End If

@@ -114,6 +114,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub CloseAsksBeforeClosingAnUnsavedImage()
         OpenImage(300, 300)
+        Assert.True(File.Exists("C:\temp\0.tif"))
         Using answers As New Dialogs("No")
             form.btnClose.PerformClick()
             Assert.Equal("Do you want to close the image without saving?", answers.Messages.Single())
@@ -124,6 +125,27 @@ Public Class Form1Tests
             form.MenuItem4.PerformClick()
         End Using
         Assert.Null(form.picImage.Image)
+        Assert.False(File.Exists("C:\temp\0.tif"))
+    End Sub
+
+    <Fact>
+    Public Sub SaveWritesATiffCopy_AndNoOpensIt()
+        OpenImage(300, 200)
+        Dim shown As Image = form.picImage.Image
+        Dim copy As String = Path.Combine(folder, "copy")
+        Using answers As New Dialogs("Save|" & copy, "OK", "No")
+            form.btnSave.PerformClick()
+            Assert.Equal({"File saved as" & copy & ".tif", "Do you want to close this image?"}, answers.Messages)
+        End Using
+        Using bmp As New Bitmap(copy & ".tif")
+            Assert.Equal(New Size(300, 200), bmp.Size)
+            For x = 0 To 299
+                For y = 0 To 199
+                    Assert.Equal(Source(x, y).ToArgb(), bmp.GetPixel(x, y).ToArgb())
+                Next
+            Next
+        End Using
+        Assert.NotSame(shown, form.picImage.Image)
     End Sub
 
     <Fact>

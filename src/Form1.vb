@@ -524,9 +524,9 @@ Public Class Form1
                 ' Reaches 100 on the last slice.
                 ToolStripProgressBar.Value = CInt(iterSlice * iterSlicePercent)
 
-                ' The start count offsets only the value tested below; the number in the name
-                ' comes from iterSlice. Int raises an error if the box text is not numeric.
-                iterSliceReal = iterSlice + Int(StartCountBox.Text)
+                ' The number in the name counts from the start count, so the first slice takes
+                ' the start count itself. Int raises an error if the box text is not numeric.
+                iterSliceReal = iterSlice - 1 + Int(StartCountBox.Text)
 
                 ' Names carry three digits at most. Slices written before the abort remain on
                 ' disk.
@@ -536,11 +536,11 @@ Public Class Form1
 
                     Exit Sub
                 ElseIf iterSliceReal >= 100 And iterSliceReal <= 999 Then
-                    outExt = CStr(iterSlice)
+                    outExt = CStr(iterSliceReal)
                 ElseIf iterSliceReal >= 10 And iterSliceReal <= 99 Then
-                    outExt = "0" & iterSlice
+                    outExt = "0" & iterSliceReal
                 ElseIf iterSliceReal >= 1 And iterSliceReal <= 9 Then
-                    outExt = "00" & iterSlice
+                    outExt = "00" & iterSliceReal
                 End If
 
                 ' There is no extension yet; CropImage adds one per stage. For example, C:\temp\ +

@@ -157,15 +157,47 @@ Public Class Form1Tests
         Assert.Empty(Application.OpenForms.OfType(Of Form2)())
     End Sub
 
+    ''' <summary>Presses Slice! and returns the message it ends with.</summary>
+    Private Function Slice() As String
+        Using answers As New Dialogs("OK")
+            form.Button1.PerformClick()
+            Return answers.Messages.Single()
+        End Using
+    End Function
+
+    ''' <summary>The names of the tiles written with the prefix, in order.</summary>
+    Private Function Tiles(ByVal prefix As String) As String()
+        Return Directory.GetFiles(folder).Select(Function(f) Path.GetFileName(f)).Where(Function(f) f.StartsWith("C:\temp\" & prefix)).OrderBy(Function(f) f).ToArray()
+    End Function
+
+    Private Shared Function Numbered(ByVal prefix As String, ByVal first As Integer, ByVal last As Integer) As String()
+        Return Enumerable.Range(first, last - first + 1).Select(Function(n) "C:\temp\" & prefix & n.ToString("000") & ".BMP").ToArray()
+    End Function
+
+    <Fact>
+    Public Sub SliceNumbersTilesFromStartCount_AndAbortsPast999()
+        OpenImage(500, 260)
+        form.TexSizeCombo.SelectedIndex = 2
+        Assert.Equal("Success slicing complete!", Slice())
+        Assert.Equal(Numbered("DEF", 1, 32), Tiles("DEF"))
+
+        form.PrefixTextBox.Text = "S"
+        form.StartCountBox.Text = "5"
+        Slice()
+        Assert.Equal(Numbered("S", 5, 36), Tiles("S"))
+
+        form.PrefixTextBox.Text = "A"
+        form.StartCountBox.Text = "995"
+        Assert.StartsWith("Slice counts over 999 are not accepted", Slice())
+        Assert.Equal(Numbered("A", 995, 999), Tiles("A"))
+    End Sub
+
     <Fact>
     Public Sub SliceTo24BitBmpWritesWrappedTiles()
         OpenImage(500, 260)
         form.TexSizeCombo.SelectedIndex = 2
         form.ColorDepthCombo.SelectedIndex = 1
-        Using answers As New Dialogs("OK")
-            form.Button1.PerformClick()
-            Assert.Equal("Success slicing complete!", answers.Messages.Single())
-        End Using
+        Assert.Equal("Success slicing complete!", Slice())
         ' Texture 64, slice 60: tile pixel (x, y) outside the corner blocks is the cell's pixel
         ' (x - 2, y - 2), wrapped into 0..59.
         For Each tile In {New With {.Name = "DEF001", .Left = 0}, New With {.Name = "DEF002", .Left = 60}}

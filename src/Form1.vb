@@ -727,16 +727,19 @@ Public Class Form1
                 outFile = strOutFilePath & ".GIF"
                 slice2.Save(outFile, System.Drawing.Imaging.ImageFormat.Gif)
                 slice2.Dispose()
+                My.Computer.FileSystem.DeleteFile(outFileTemp)
 
             Case 2
                 outFile = strOutFilePath & ".JPG"
                 slice2.Save(outFile, System.Drawing.Imaging.ImageFormat.Jpeg)
                 slice2.Dispose()
+                My.Computer.FileSystem.DeleteFile(outFileTemp)
 
             Case 3
                 outFile = strOutFilePath & ".TIF"
                 slice2.Save(outFile, System.Drawing.Imaging.ImageFormat.Tiff)
                 slice2.Dispose()
+                My.Computer.FileSystem.DeleteFile(outFileTemp)
 
             Case 4
                 If ColorDepthCombo.SelectedIndex = 1 Then

@@ -193,6 +193,19 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub SliceToGifJpegAndTiffLeavesOnlyTheTiles()
+        OpenImage(500, 260)
+        form.TexSizeCombo.SelectedIndex = 2
+        For Each fileType In {1, 2, 3}
+            form.FileTypeCombo.SelectedIndex = fileType
+            Slice()
+        Next
+        Dim written As String() = Tiles("DEF")
+        Assert.Equal(96, written.Length)
+        Assert.Equal({".GIF", ".JPG", ".TIF"}, written.Select(Function(f) Path.GetExtension(f)).Distinct().OrderBy(Function(f) f))
+    End Sub
+
+    <Fact>
     Public Sub SliceTo24BitBmpWritesWrappedTiles()
         OpenImage(500, 260)
         form.TexSizeCombo.SelectedIndex = 2

@@ -828,6 +828,7 @@ Public Class Form1
         Dim hei = BitConverter.ToInt32(fBytes, 22)
         Dim bitdepth = BitConverter.ToInt16(fBytes, 28)
         Dim colpalap As Integer = BitConverter.ToInt32(fBytes, 46)
+        If colpalap = 0 Then colpalap = (dataos - 54) / 4
         Dim Filename = fNames
         Dim data(fSize) As Byte
 
@@ -865,7 +866,8 @@ Public Class Form1
             Next x
             ' Palette entries start at byte 54, after the 14-byte file header and the 40-byte info
             ' header. Each is stored as blue, green, red, reserved and is written as a red, green,
-            ' blue triple. If the colours-used field is 0, no entries are written.
+            ' blue triple. If the colours-used field is 0, every entry between byte 54 and the pixel
+            ' data is written.
             For y = 0 To (colpalap - 1)
                 t2 = data(y * 4 + 54)
                 t3 = data(y * 4 + 55)

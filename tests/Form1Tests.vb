@@ -23,13 +23,13 @@ Public Class Form1Tests
         form.Close()
     End Sub
 
-    ''' <summary>A width x height PNG whose pixel (x, y) is Source(x, y).</summary>
-    Private Function MakeImage(ByVal width As Integer, ByVal height As Integer) As String
+    ''' <summary>A width x height PNG whose pixel (x, y) is pixel(x, y).</summary>
+    Private Function MakeImage(ByVal width As Integer, ByVal height As Integer, ByVal pixel As Func(Of Integer, Integer, Color)) As String
         Dim file As String = Path.Combine(folder, "terrain.png")
         Using bmp As New Bitmap(width, height)
             For x = 0 To width - 1
                 For y = 0 To height - 1
-                    bmp.SetPixel(x, y, Source(x, y))
+                    bmp.SetPixel(x, y, pixel(x, y))
                 Next
             Next
             bmp.Save(file, Imaging.ImageFormat.Png)
@@ -41,8 +41,16 @@ Public Class Form1Tests
         Return Color.FromArgb(x Mod 256, y Mod 256, (x \ 256) * 64 + (y \ 256) * 16 + (x + y) Mod 16)
     End Function
 
-    Private Sub OpenImage(ByVal width As Integer, ByVal height As Integer)
-        Using New Dialogs("Open|" & MakeImage(width, height))
+    ''' <summary>
+    ''' Four flat colours in 7-pixel squares. Their channels have the low three bits clear, which
+    ''' Mono's GIF encoder, and with it the 8-bit path, keeps exactly.
+    ''' </summary>
+    Private Shared Function Flat(ByVal x As Integer, ByVal y As Integer) As Color
+        Return {Color.Black, Color.FromArgb(248, 0, 0), Color.FromArgb(0, 248, 0), Color.FromArgb(0, 0, 248)}((x \ 7 + y \ 7) Mod 4)
+    End Function
+
+    Private Sub OpenImage(ByVal width As Integer, ByVal height As Integer, Optional ByVal pixel As Func(Of Integer, Integer, Color) = Nothing)
+        Using New Dialogs("Open|" & MakeImage(width, height, If(pixel, AddressOf Source)))
             form.btnOpen.PerformClick()
         End Using
     End Sub
@@ -203,6 +211,24 @@ Public Class Form1Tests
         Dim written As String() = Tiles("DEF")
         Assert.Equal(96, written.Length)
         Assert.Equal({".GIF", ".JPG", ".TIF"}, written.Select(Function(f) Path.GetExtension(f)).Distinct().OrderBy(Function(f) f))
+    End Sub
+
+    <Fact>
+    Public Sub SliceToRawWritesIndicesAndTheirPalette()
+        OpenImage(500, 260, AddressOf Flat)
+        form.TexSizeCombo.SelectedIndex = 2
+        form.FileTypeCombo.SelectedIndex = 4
+        Slice()
+        Dim raw As Byte() = File.ReadAllBytes("C:\temp\DEF002.RAW")
+        Dim act As Byte() = File.ReadAllBytes("C:\temp\DEF002.ACT")
+        Assert.Equal(64 * 64, raw.Length)
+        Assert.NotEmpty(act)
+        For x = 2 To 61
+            For y = 2 To 61
+                Dim i As Integer = raw(y * 64 + x) * 3
+                Assert.Equal(Flat(60 + x - 2, y - 2).ToArgb(), Color.FromArgb(act(i), act(i + 1), act(i + 2)).ToArgb())
+            Next
+        Next
     End Sub
 
     <Fact>

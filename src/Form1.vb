@@ -972,7 +972,7 @@ Public Class Form1
                 FileIO.FileSystem.DeleteFile(".\NiceSlice.ini")
             End If
             'open stream and write to ini
-            myWriter = FileIO.FileSystem.OpenTextFileWriter(".\Niceslice.ini", True)
+            myWriter = FileIO.FileSystem.OpenTextFileWriter(".\NiceSlice.ini", True)
             ' The string ends with vbCrLf and WriteLine adds another, so an empty fourth line is
             ' written; OpenConfig's line count includes it.
             strSave = "========================================" & vbCrLf & "Nice Slice Configuration File v0.5" & vbCrLf & "========================================" & vbCrLf

@@ -85,6 +85,35 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub SettingsSavedOnClosingComeBackAtTheNextStart()
+        form.TexSizeCombo.SelectedIndex = 2
+        form.FileTypeCombo.SelectedIndex = 1
+        form.PrefixTextBox.Text = "TER"
+        form.StartCountBox.Text = "010"
+        form.outPathBox.Text = "out"
+        form.Close()
+        Using again As New Form1()
+            again.Show()
+            Assert.Equal("64 (Default)", again.TexSizeCombo.Text)
+            Assert.Equal("GIF", again.FileTypeCombo.Text)
+            Assert.Equal("RGB (24-bit)", again.ColorDepthCombo.Text)
+            Assert.Equal("TER", again.PrefixTextBox.Text)
+            Assert.Equal("010", again.StartCountBox.Text)
+            Assert.Equal("out", again.outPathBox.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DamagedSettingsBringOpenConfigsMessage_AndTheWindowStillOpens()
+        File.WriteAllLines(".\NiceSlice.ini", {"", "", "", "", "", "", "", "", "", "Texture Size=big"})
+        Using answers As New Dialogs("OK"), damaged As New Form1()
+            damaged.Show()
+            Assert.StartsWith("FAIL! There was an error reading NiceSlice.ini", answers.Messages.Single())
+            Assert.True(damaged.Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FileTypeSetsAndLocksColorDepth()
         form.FileTypeCombo.SelectedIndex = 2
         Assert.Equal("RGB (24-bit)", form.ColorDepthCombo.Text)

@@ -82,6 +82,12 @@ Public Class Form1Tests
         Assert.Equal("Texture Size: 64 x 64", form.TexSizeOutput.Text)
         Assert.Equal("Slice Size: 60 x 60", form.SliceSizeOutput.Text)
         Assert.Equal("Total Slices: 32", form.SliceTotalOutput.Text)
+
+        Using New Dialogs("Yes", "Open|" & MakeImage(130, 70, AddressOf Source))
+            form.MenuItem2.PerformClick()
+        End Using
+        Assert.Equal("Source Size: 130x70", form.SourceFileSizeOutput.Text)
+        Assert.Equal("Total Slices: 2", form.SliceTotalOutput.Text)
     End Sub
 
     <Fact>

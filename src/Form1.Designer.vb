@@ -222,13 +222,13 @@ Partial Class Form1
         'MenuItem4
         '
         Me.MenuItem4.Index = 2
-        Me.MenuItem4.Shortcut = System.Windows.Forms.Shortcut.CtrlC
+        Me.MenuItem4.Shortcut = System.Windows.Forms.Shortcut.CtrlW
         Me.MenuItem4.Text = "Close"
         '
         'MenuItem6
         '
         Me.MenuItem6.Index = 3
-        Me.MenuItem6.Shortcut = System.Windows.Forms.Shortcut.CtrlX
+        Me.MenuItem6.Shortcut = System.Windows.Forms.Shortcut.CtrlQ
         Me.MenuItem6.Text = "Exit"
         '
         'MenuItem7

@@ -172,6 +172,19 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub CopyAndCutKeysInATextBoxLeaveCloseAndExitAlone()
+        OpenImage(300, 300)
+        Dim processCmdKey As Reflection.MethodInfo = form.PrefixTextBox.GetType().GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Using answers As New Dialogs()
+            For Each key In {Keys.C, Keys.X}
+                processCmdKey.Invoke(form.PrefixTextBox, {Message.Create(form.PrefixTextBox.Handle, &H100, New IntPtr(key), IntPtr.Zero), Keys.Control Or key})
+                Assert.Empty(answers.Messages)
+            Next
+        End Using
+        Assert.NotNull(form.picImage.Image)
+    End Sub
+
+    <Fact>
     Public Sub SaveWritesATiffCopy_AndNoOpensIt()
         OpenImage(300, 200)
         Dim shown As Image = form.picImage.Image

@@ -20,6 +20,8 @@ Public Class Form1
     Dim down As Point
     Dim strFilePath As String
     Dim strPath As String
+    ' The output dir at the last load, which holds that image's frame copies.
+    Dim strFramePath As String
     Dim strFileName As String
     Dim g As Graphics
     Dim totFrame As Integer
@@ -83,9 +85,10 @@ Public Class Form1
         totFrame = objImage.GetFrameCount(objDimension)
         Dim i As Integer = 0
         curF = 0
+        strFramePath = strPath
         For i = 0 To (totFrame - 1)
             objImage.SelectActiveFrame(objDimension, curF)
-            objImage.Save(strPath & curF & ".tif", ImageFormat.Tiff)
+            objImage.Save(strFramePath & curF & ".tif", ImageFormat.Tiff)
             curF = curF + 1
         Next
         ' The loop above left curF at totFrame, so it is reset to show the first frame.
@@ -128,11 +131,13 @@ Public Class Form1
         Dim DeleteFalse As Boolean = True
         If isDelete = False Then
             Dim tmpBmp As Image
-            tmpBmp = Image.FromFile(strPath & curF & ".tif")
+            tmpBmp = Image.FromFile(strFramePath & curF & ".tif")
+            tmpBmp.Dispose()
         End If
         If isDelete = DeleteFalse Then
             Dim tmpBmp As Image
             tmpBmp = Image.FromFile(strFilePath)
+            tmpBmp.Dispose()
         End If
         Dim objDimension As New System.Drawing.Imaging.FrameDimension(objImage.FrameDimensionsList(0))
         objImage.SelectActiveFrame(objDimension, curF)
@@ -241,19 +246,20 @@ Public Class Form1
             strFileName = SaveFileDialog1.FileName
             strFileName = strFileName & ".tif"
             Cursor = Cursors.WaitCursor
-            Dim tmpBMP As New System.Drawing.Bitmap(strPath & curF & ".tif")
+            Dim tmpBMP As New System.Drawing.Bitmap(strFramePath & curF & ".tif")
             Dim myImageCodecInfo As ImageCodecInfo = GetEncoderInfo("image/tiff")
             Dim myEncoder1 As System.Drawing.Imaging.Encoder = System.Drawing.Imaging.Encoder.SaveFlag
             Dim myEncoderParameters As New System.Drawing.Imaging.EncoderParameters(1)
             Dim myEncoderParameter1 As New System.Drawing.Imaging.EncoderParameter(myEncoder1, System.Drawing.Imaging.EncoderValue.MultiFrame)
             myEncoderParameters.Param(0) = myEncoderParameter1
             tmpBMP.Save(strFileName, myImageCodecInfo, myEncoderParameters)
+            tmpBMP.Dispose()
             frameCount = 1
             Dim i2 As System.Drawing.Bitmap
             Try
                 For i = 0 To frameCount
-                    If System.IO.File.Exists(strPath & pageNo & ".tif") Then
-                        i2 = New Drawing.Bitmap(strPath & pageNo & ".tif")
+                    If System.IO.File.Exists(strFramePath & pageNo & ".tif") Then
+                        i2 = New Drawing.Bitmap(strFramePath & pageNo & ".tif")
                         myEncoderParameter1 = New EncoderParameter(myEncoder1, EncoderValue.FrameDimensionPage)
                         myEncoderParameters.Param(0) = myEncoderParameter1
                         i2.Dispose()
@@ -282,11 +288,11 @@ Public Class Form1
     Private Sub disposeFrame()
         Dim i As Integer
         Try
-            frameCount = 1
+            frameCount = totFrame - 1
             For i = 0 To frameCount
                 pageNo = i
-                If File.Exists(strPath & pageNo & ".tif") Then
-                    File.Delete(strPath & pageNo & ".tif")
+                If File.Exists(strFramePath & pageNo & ".tif") Then
+                    File.Delete(strFramePath & pageNo & ".tif")
                 End If
             Next i
         Catch ex As Exception

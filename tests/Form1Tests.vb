@@ -157,6 +157,8 @@ Public Class Form1Tests
     <Fact>
     Public Sub CloseAsksBeforeClosingAnUnsavedImage()
         OpenImage(300, 300)
+        ' Written after the open: Mono's first file dialog can hang on a backslash in a file name.
+        File.WriteAllText("C:\temp\1.tif", "the user's own file")
         Assert.True(File.Exists("C:\temp\0.tif"))
         Using answers As New Dialogs("No")
             form.btnClose.PerformClick()
@@ -169,6 +171,7 @@ Public Class Form1Tests
         End Using
         Assert.Null(form.picImage.Image)
         Assert.False(File.Exists("C:\temp\0.tif"))
+        Assert.True(File.Exists("C:\temp\1.tif"))
     End Sub
 
     <Fact>
@@ -187,6 +190,7 @@ Public Class Form1Tests
     <Fact>
     Public Sub SaveWritesATiffCopy_AndNoOpensIt()
         OpenImage(300, 200)
+        form.outPathBox.Text = "out"
         Dim shown As Image = form.picImage.Image
         Dim copy As String = Path.Combine(folder, "copy")
         Using answers As New Dialogs("Save|" & copy, "OK", "No")

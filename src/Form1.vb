@@ -333,6 +333,7 @@ Public Class Form1
                     isDelete = True
                     strFilePath = ""
                     disposeFrame()
+                    totFrame = 0
                 End If
             End If
         End If
@@ -510,6 +511,7 @@ Public Class Form1
         Dim iterSliceReal As Integer
         Dim posX As Integer = 0
         Dim posY As Integer = 0
+        If checkPath() = False Then Exit Sub
         iterSlice = 0
         iterSliceReal = 0
         ' If iterSliceReal is 0 or less, no branch below matches, and the previous outExt, at

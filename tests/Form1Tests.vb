@@ -172,6 +172,14 @@ Public Class Form1Tests
         Assert.Null(form.picImage.Image)
         Assert.False(File.Exists("C:\temp\0.tif"))
         Assert.True(File.Exists("C:\temp\1.tif"))
+
+        ' With the image gone, Texture Size and Slice! have nothing to read.
+        Using answers As New Dialogs()
+            form.TexSizeCombo.SelectedIndex = 2
+            form.Button1.PerformClick()
+            Assert.Empty(answers.Messages)
+        End Using
+        Assert.Equal("No file loaded.", form.SourceFileSizeOutput.Text)
     End Sub
 
     <Fact>

@@ -210,6 +210,8 @@ Public Class Form1
             strFilePath = OpenFileDialog1.FileName.ToString
             If strFilePath = "" Then
                 OpenFileDialog1.ShowDialog()
+                strFilePath = OpenFileDialog1.FileName.ToString
+                If strFilePath <> "" Then loadImage(strFilePath)
             Else
                 loadImage(strFilePath)
             End If

@@ -128,13 +128,12 @@ Public Class Form1
     End Sub
 
     Private Sub DisplayFrame()
-        Dim DeleteFalse As Boolean = True
         If isDelete = False Then
             Dim tmpBmp As Image
             tmpBmp = Image.FromFile(strFramePath & curF & ".tif")
             tmpBmp.Dispose()
         End If
-        If isDelete = DeleteFalse Then
+        If isDelete = True Then
             Dim tmpBmp As Image
             tmpBmp = Image.FromFile(strFilePath)
             tmpBmp.Dispose()
@@ -207,10 +206,10 @@ Public Class Form1
             OpenFileDialog1.FilterIndex = 1
             OpenFileDialog1.Title = "Select terrain image file"
             OpenFileDialog1.ShowDialog()
-            strFilePath = OpenFileDialog1.FileName.ToString
+            strFilePath = OpenFileDialog1.FileName
             If strFilePath = "" Then
                 OpenFileDialog1.ShowDialog()
-                strFilePath = OpenFileDialog1.FileName.ToString
+                strFilePath = OpenFileDialog1.FileName
                 If strFilePath <> "" Then loadImage(strFilePath)
             Else
                 loadImage(strFilePath)
@@ -590,7 +589,7 @@ Public Class Form1
         Dim outFileTemp As String
 
         Using bmpSource = Image.FromFile(strFilePath)
-            Using slice As Bitmap = New Bitmap((SliceSizeX), (SliceSizeY))
+            Using slice As Bitmap = New Bitmap(SliceSizeX, SliceSizeY)
                 Using g As Graphics = Graphics.FromImage(slice)
                     outFile = strOutFilePath & ".TM1"
                     ' Drawing the whole source at a negative offset into a slice-sized bitmap
@@ -603,7 +602,7 @@ Public Class Form1
         End Using
 
         Using bmpSource = Image.FromFile(outFile)
-            Using slice As Bitmap = New Bitmap((TexSizeX), (TexSizeY))
+            Using slice As Bitmap = New Bitmap(TexSizeX, TexSizeY)
                 Using g As Graphics = Graphics.FromImage(slice)
                     outFileTemp = strOutFilePath & ".TM2"
                     ' Centres the slice in the texture: (256 - 240) / 2 = 8. Textures are square,
@@ -828,7 +827,7 @@ Public Class Form1
     ''' .TM4 file.
     ''' </summary>
     Private Sub readBitmap2()
-        Dim fNames As String = (strOutFilePath & ".TM4")
+        Dim fNames As String = strOutFilePath & ".TM4"
         Dim fBytes = My.Computer.FileSystem.ReadAllBytes(fNames)
         ' Offsets follow the BMP headers: file size at 2, start of pixel data at 10, width at 18,
         ' height at 22, bits per pixel at 28, and colours used at 46.
@@ -839,12 +838,11 @@ Public Class Form1
         Dim bitdepth = BitConverter.ToInt16(fBytes, 28)
         Dim colpalap As Integer = BitConverter.ToInt32(fBytes, 46)
         If colpalap = 0 Then colpalap = (dataos - 54) / 4
-        Dim Filename = fNames
         Dim data(fSize) As Byte
 
         ' read data to byte array
         Dim str As FileStream
-        str = New FileStream(Filename, FileMode.Open)
+        str = New FileStream(fNames, FileMode.Open)
         Try
             Dim x As Integer
             For x = 0 To (fSize - 1)

@@ -853,10 +853,10 @@ Public Class Form1
         End Try
 
         ' writing of data
-        Dim t1 As Byte
-        Dim t2 As Byte
-        Dim t3 As Byte
-        Dim t4 As Byte
+        Dim reserved As Byte
+        Dim blue As Byte
+        Dim green As Byte
+        Dim red As Byte
         Dim outFile2 As String = strOutFilePath & ".RAW"
         Dim outFile As String = strOutFilePath & ".ACT"
 
@@ -877,13 +877,13 @@ Public Class Form1
             ' blue triple. If the colours-used field is 0, every entry between byte 54 and the pixel
             ' data is written.
             For y = 0 To (colpalap - 1)
-                t2 = data(y * 4 + 54)
-                t3 = data(y * 4 + 55)
-                t4 = data(y * 4 + 56)
-                t1 = data(y * 4 + 57)
-                outStream.WriteByte(t4)
-                outStream.WriteByte(t3)
-                outStream.WriteByte(t2)
+                blue = data(y * 4 + 54)
+                green = data(y * 4 + 55)
+                red = data(y * 4 + 56)
+                reserved = data(y * 4 + 57)
+                outStream.WriteByte(red)
+                outStream.WriteByte(green)
+                outStream.WriteByte(blue)
             Next y
         Finally
             outStream2.Close()
